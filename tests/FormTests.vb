@@ -136,7 +136,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub TheDepthBoxLimitsTheScanAndReportsText()
+    Public Sub TheDepthBoxLimitsTheScanAndRejectsText()
         Using target As Form = OpenTarget("Limited"), explorer As frmAppExplorer = OpenExplorer()
             Choose(explorer.lstTopLevelApps, "Limited")
             explorer.txtNestedLevels.Text = "1"
