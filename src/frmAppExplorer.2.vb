@@ -85,6 +85,7 @@ Public Class frmAppExplorer
             Dim topLevel As TopLevelWindow
             Dim cdl As New ctrlDetails
             topLevel = CType(lstTopLevelApps.SelectedItem, TopLevelWindow)
+            If topLevel Is Nothing Then Exit Sub
             Dim longHwnd As IntPtr
             lblHandle.Text = topLevel.windowHandle
             lblClass.Text = topLevel.ClassName

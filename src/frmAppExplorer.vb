@@ -442,9 +442,12 @@ Public Class frmAppExplorer
     End Sub
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        ' Unlike the Load handler, this call has no Try. A bad nested-level value raises its error
-        ' here.
-        FindWindowLike(0, False)
+        ' A bad nested-level value raises its error here, and the message box shows it.
+        Try
+            FindWindowLike(0, False)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     ''' <summary>

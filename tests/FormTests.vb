@@ -149,6 +149,7 @@ Public Class FormTests
             Dim message As String = MessageShownBy(Sub() explorer.lstAppWindows.SelectedIndex = 0)
             Assert.Equal(Assert.Throws(Of FormatException)(Function() Convert.ToInt16("many")).Message, message)
             Assert.Empty(mdl_dtControls.Rows)
+            Assert.Equal(message, MessageShownBy(AddressOf explorer.btnRefresh.PerformClick))
         End Using
     End Sub
 
