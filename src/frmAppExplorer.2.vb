@@ -48,7 +48,7 @@ Public Class frmAppExplorer
                 Exit Do
             End If
             itot = Child
-            l = GetWindowLong(itot, -12)
+            l = GetWindowLong(itot, GWL_ID)
         Loop
 
     End Sub

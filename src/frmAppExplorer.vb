@@ -65,7 +65,7 @@ Public Class frmAppExplorer
                 Exit Do
             End If
             prevHwnd = nextHwnd
-            lngResult = GetWindowLong(CInt(prevHwnd), -12)
+            lngResult = GetWindowLong(CInt(prevHwnd), GWL_ID)
         Loop
     End Sub
     ''' <summary>
