@@ -253,7 +253,7 @@ Public Class frmAppExplorer
 
                         If level = 1 And strBuffer <> "" Then
 
-                            lstTopLevelApps.Items.Add(New TopLevelWindow(strBuffer, CInt(hWnd), ClassName))
+                            lstTopLevelApps.Items.Add(New TopLevelWindow(strBuffer, hWnd, ClassName))
 
                         End If
                     End If
@@ -263,7 +263,7 @@ Public Class frmAppExplorer
                     ' through its arguments. They are then stored with hWndStart as the parent and
                     ' the current level as the depth.
                     GetControlInfo(hWnd, wControl, wClassName, wPosLeft, wPosTop, wWidth, wHeight, ClientWindowText)
-                    subSaveControlDetails(hWndStart, CInt(hWnd), wControl, wClassName, wPosLeft, wPosTop, wWidth, wHeight, CInt(level), ClientWindowText)
+                    subSaveControlDetails(hWndStart, hWnd, wControl, wClassName, wPosLeft, wPosTop, wWidth, wHeight, level, ClientWindowText)
 
                 End If
 
@@ -320,7 +320,7 @@ Public Class frmAppExplorer
 
                         If strBuffer <> "" Then
 
-                            lstAppWindows.Items.Add(New TopLevelWindow(strBuffer, CInt(hWnd), ClassName))
+                            lstAppWindows.Items.Add(New TopLevelWindow(strBuffer, hWnd, ClassName))
 
                         End If
                     End If
