@@ -86,15 +86,13 @@ Public Class frmAppExplorer
             Dim cdl As New ctrlDetails
             topLevel = CType(lstTopLevelApps.SelectedItem, TopLevelWindow)
             If topLevel Is Nothing Then Exit Sub
-            Dim longHwnd As IntPtr
             lblHandle.Text = topLevel.windowHandle
             lblClass.Text = topLevel.ClassName
-            longHwnd = topLevel.windowHandle
             lblWindowText.Text = topLevel.ToString
             ' The table is cleared first so rows from a previously selected window do not stay in
             ' the grid.
             mdl_dtControls.Clear()
-            FindWindowLike(longHwnd, True)
+            FindWindowLike(topLevel.windowHandle, True)
 
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -105,7 +105,6 @@ Public Class frmAppExplorer
             Dim SelectedApp As TopLevelWindow
             Dim strClassName As String
             Dim strWindowText As String
-            Dim ptr As IntPtr
             SelectedApp = CType(lstTopLevelApps.SelectedItem, TopLevelWindow)
             If SelectedApp Is Nothing Then Exit Sub
 
@@ -113,15 +112,14 @@ Public Class frmAppExplorer
             lblHandle.Text = SelectedApp.windowHandle
             strClassName = SelectedApp.ClassName
             lblClass.Text = strClassName
-            ptr = SelectedApp.windowHandle
             strWindowText = SelectedApp.ToString
             lblWindowText.Text = strWindowText
             mdl_dtControls.Clear()
             ctrWindows = 0
             lstAppWindows.Items.Clear()
-            lstAppWindows.Items.Add(New TopLevelWindow(strWindowText, ptr, strClassName))
+            lstAppWindows.Items.Add(New TopLevelWindow(strWindowText, SelectedApp.windowHandle, strClassName))
             ' This lists the other visible, titled windows owned by the chosen window.
-            FindWindowLikeWithText(CInt(ptr), False)
+            FindWindowLikeWithText(SelectedApp.windowHandle, False)
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -459,17 +457,15 @@ Public Class frmAppExplorer
         Try
             Dim SelectedApp As TopLevelWindow
 
-            Dim ptr As IntPtr
             SelectedApp = CType(lstAppWindows.SelectedItem, TopLevelWindow)
             If SelectedApp Is Nothing Then Exit Sub
 
             Dim wSelect As ctrlDetails
             lblSubHandle.Text = SelectedApp.windowHandle
-            ptr = SelectedApp.windowHandle
             lblSubWindowText.Text = SelectedApp.ToString
             mdl_dtControls.Clear()
 
-            FindWindowLike(CInt(ptr), True)
+            FindWindowLike(SelectedApp.windowHandle, True)
 
 
         Catch ex As Exception
