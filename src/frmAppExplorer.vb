@@ -20,11 +20,11 @@ Public Class frmAppExplorer
     Public Shared Function GetChildWindows(ByVal ParentHandle As Integer) As IntPtr()
 
         Dim ReturnList As New List(Of IntPtr)
-        Dim pinnedList As GCHandle = GCHandle.Alloc(ReturnList)
+        Dim ListHandle As GCHandle = GCHandle.Alloc(ReturnList)
         Try
-            EnumChildWindows(CType(ParentHandle, IntPtr), AddressOf EnumWindow, GCHandle.ToIntPtr(pinnedList))
+            EnumChildWindows(CType(ParentHandle, IntPtr), AddressOf EnumWindow, GCHandle.ToIntPtr(ListHandle))
         Finally
-            If pinnedList.IsAllocated Then pinnedList.Free()
+            If ListHandle.IsAllocated Then ListHandle.Free()
 
         End Try
 
@@ -382,7 +382,7 @@ Public Class frmAppExplorer
         Dim intHandle As Integer
         Dim strXMLFilePath As String
         Dim strDateMarkString As String
-        Dim strWindowTitle As String
+        Dim strSubHandle As String
 
         ' If the text does not parse, intHandle stays 0 and the user is asked to select an
         ' application instead.
@@ -390,7 +390,7 @@ Public Class frmAppExplorer
 
         ' The file name takes this text from lblSubHandle, the handle of the window picked in
         ' lstAppWindows, which may be empty.
-        strWindowTitle = lblSubHandle.Text
+        strSubHandle = lblSubHandle.Text
         '
         'Assemble Document Name
         '
@@ -414,7 +414,7 @@ Public Class frmAppExplorer
 
             Me.WindowState = FormWindowState.Normal
 
-            strXMLFilePath = Application.StartupPath & "\AppExtract-" & strWindowTitle & strDateMarkString & ".XML"
+            strXMLFilePath = Application.StartupPath & "\AppExtract-" & strSubHandle & strDateMarkString & ".XML"
 
             ' The rows from the last control scan are written as XML. If no window was scanned
             ' since the table was cleared, the report has no rows.
