@@ -39,16 +39,16 @@ Public Class frmAppExplorer
 
     Private Sub subExploreWindow(ByVal pHwnd As Integer)
         Dim Child As Long
-        Dim itot As Long
-        Dim l As Long
+        Dim prevHwnd As Long
+        Dim lngResult As Long
 
         Do
-            Child = FindWindowEx(pHwnd, itot, "Edit", vbNullString)
+            Child = FindWindowEx(pHwnd, prevHwnd, "Edit", vbNullString)
             If Child = 0 Then
                 Exit Do
             End If
-            itot = Child
-            l = GetWindowLong(itot, GWL_ID)
+            prevHwnd = Child
+            lngResult = GetWindowLong(prevHwnd, GWL_ID)
         Loop
 
     End Sub
@@ -235,8 +235,8 @@ Public Class frmAppExplorer
                         End If
                     End If
                 Else
-                    GetControlInfo(hWndChild, ID, strText, intLeft, intTop, intWidth, intHeight, Class_Name)
-                    subSaveControlDetails(hWndStart, hWndChild, ID, strText, intLeft, intTop, intWidth, intHeight, level, Class_Name)
+                    GetControlInfo(hWndChild, ID, Class_Name, intLeft, intTop, intWidth, intHeight, strText)
+                    subSaveControlDetails(hWndStart, hWndChild, ID, Class_Name, intLeft, intTop, intWidth, intHeight, level, strText)
                 End If
                 hWndChild = GetWindow(hWndChild, GW_HWNDNEXT)
             Loop
